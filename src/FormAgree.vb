@@ -1,0 +1,3 @@
+Public Class FormAgree
+
+End Class

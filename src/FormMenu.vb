@@ -1,0 +1,3 @@
+Public Class FormMenu
+
+End Class
