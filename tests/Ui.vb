@@ -26,14 +26,11 @@ Friend Module Ui
     End Sub
 
     ''' <summary>
-    ''' Records what Windows itself keeps in HKLM: the processor and, if given, an installed .NET
-    ''' runtime.
+    ''' Records what Windows itself keeps in HKLM: the processor and an installed .NET runtime.
     ''' </summary>
     Public Sub SetMachine(ByVal pRuntime As String)
         SetValue(Registry.LocalMachine, "System\CurrentControlSet\Control\Session Manager\Environment", "PROCESSOR_ARCHITECTURE", "x86")
-        If pRuntime IsNot Nothing Then
-            SetValue(Registry.LocalMachine, "Software\Microsoft\NET Framework Setup\NDP\" & pRuntime, "Install", 1)
-        End If
+        SetValue(Registry.LocalMachine, "Software\Microsoft\NET Framework Setup\NDP\" & pRuntime, "Install", 1)
     End Sub
 
     Public Sub Pump()
