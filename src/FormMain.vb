@@ -84,8 +84,8 @@ Public Class FormMain
     ''' </summary>
     Private Function GetRegistryValue(ByVal pKey As String, ByVal pValueName As String, ByRef rValue As String, Optional ByVal pLocalMachine As Boolean = False) As Boolean
         Dim vFunc As Boolean
+        Dim vRegKey As Microsoft.Win32.RegistryKey = Nothing
         Try
-            Dim vRegKey As Microsoft.Win32.RegistryKey
             If pLocalMachine Then
                 vRegKey = Registry.LocalMachine.OpenSubKey(pKey)
             Else
@@ -99,11 +99,12 @@ Public Class FormMain
             Else
                 rValue = vObj.ToString
             End If
-            vRegKey.Close()
             vFunc = True
         Catch ex As NullReferenceException
             rValue = "レジストリ［" & pKey & "］の［" & pValueName & "］がありません！"
             vFunc = False
+        Finally
+            If vRegKey IsNot Nothing Then vRegKey.Close()
         End Try
         Return vFunc
 
@@ -379,6 +380,7 @@ Public Class FormMain
             vFunc = True
         End If
         vProc.WaitForExit()
+        vProc.Close()
         Return vFunc
     End Function
 
@@ -438,6 +440,7 @@ Public Class FormMain
         vSbSetting.Append(vProc.StandardError.ReadToEnd())
         vSbSetting.Append(vbCrLf)
         vProc.WaitForExit()
+        vProc.Close()
         Return vSbSetting.ToString
 
     End Function
