@@ -94,7 +94,7 @@ Public Class FormBase
     ''' <param name="e">イベントの情報を含んだオブジェクト</param>
     Private Sub btnChkSetting_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Opening from the menu only checks the settings and never configures them.
-        Me.ShowFormMain(Me.frmMenu, "CheckSetting")
+        Me.ShowFormMain(Me.frmMenu, FormMain.MODE_CHECKSETTING)
     End Sub
 
     ''' <summary>
@@ -125,7 +125,7 @@ Public Class FormBase
 
         ' Setting mode starts only after both the agreement and this OK. Cancel leaves the
         ' agreement screen showing.
-        Me.ShowFormMain(Me.frmAgree, "Setting")
+        Me.ShowFormMain(Me.frmAgree, FormMain.MODE_SETTING)
     End Sub
 
     ''' <summary>
@@ -135,7 +135,7 @@ Public Class FormBase
     ''' <param name="e">イベントの情報を含んだオブジェクト</param>
     Private Sub btnNotAgree_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Declining still opens the main screen, but only in check mode.
-        Me.ShowFormMain(Me.frmAgree, "CheckSetting")
+        Me.ShowFormMain(Me.frmAgree, FormMain.MODE_CHECKSETTING)
     End Sub
 
     ''' <summary>
