@@ -40,14 +40,14 @@ Public Class FormBase
         Me.frmAgree.Owner = Me
         AddHandler Me.frmAgree.btnAgree.Click, AddressOf btnAgree_Click
         AddHandler Me.frmAgree.btnNotAgree.Click, AddressOf btnNotAgree_Click
-        AddHandler Me.frmAgree.btnGoMenu.Click, AddressOf btnGoMenu1_Click
+        AddHandler Me.frmAgree.btnGoMenu.Click, AddressOf FormAgree_btnGoMenu_Click
         AddHandler Me.frmAgree.FormClosing, AddressOf Me.FormBase_FormClosing
         AddHandler Me.frmAgree.FormClosed, AddressOf Me.FormAgree_FormClosed
 
         'メインフォーム
         Me.frmMain = New FormMain
         Me.frmMain.Owner = Me
-        AddHandler Me.frmMain.btnGoMenu.Click, AddressOf btnGoMenu2_Click
+        AddHandler Me.frmMain.btnGoMenu.Click, AddressOf FormMain_btnGoMenu_Click
         AddHandler Me.frmMain.FormClosing, AddressOf Me.FormBase_FormClosing
         AddHandler Me.frmMain.FormClosed, AddressOf Me.FormMain_FormClosed
 
@@ -143,7 +143,7 @@ Public Class FormBase
     ''' </summary>
     ''' <param name="sender">イベント発生の呼び出し元オブジェクト</param>
     ''' <param name="e">イベントの情報を含んだオブジェクト</param>
-    Private Sub btnGoMenu1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FormAgree_btnGoMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Me.ShowFormMenu(Me.frmAgree)
     End Sub
 
@@ -164,7 +164,7 @@ Public Class FormBase
     ''' </summary>
     ''' <param name="sender">イベント発生の呼び出し元オブジェクト</param>
     ''' <param name="e">イベントの情報を含んだオブジェクト</param>
-    Private Sub btnGoMenu2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FormMain_btnGoMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Me.ShowFormMenu(Me.frmMain)
     End Sub
 
