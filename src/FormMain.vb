@@ -71,8 +71,8 @@ Public Class FormMain
     Public Function IsAdministrator() As Boolean
         Dim vFunc As Boolean
         Dim vID As WindowsIdentity = WindowsIdentity.GetCurrent
-        Dim Vprincipal As WindowsPrincipal = New WindowsPrincipal(vID)
-        vFunc = Vprincipal.IsInRole(WindowsBuiltInRole.Administrator)
+        Dim vPrincipal As WindowsPrincipal = New WindowsPrincipal(vID)
+        vFunc = vPrincipal.IsInRole(WindowsBuiltInRole.Administrator)
         Return vFunc
     End Function
 
@@ -171,24 +171,24 @@ Public Class FormMain
     Private Sub SetMsgColor(ByVal pColor As Color, ByVal pStartStr As String, ByVal pEndStr As String)
         With rtxtInfo
             Dim StartIndex As Integer = 0
-            Dim colorIndex As Integer = 0
+            Dim EndIndex As Integer = 0
             While (True)
                 StartIndex = (.Text.IndexOf(pStartStr, StartIndex))
                 If (StartIndex = -1) Then
                     Exit While
                 End If
-                colorIndex = (.Text.IndexOf(pEndStr, StartIndex))
-                If (colorIndex = -1) Then
+                EndIndex = (.Text.IndexOf(pEndStr, StartIndex))
+                If (EndIndex = -1) Then
                     Exit While
                 End If
                 .SelectionStart = StartIndex
                 ' The +1 includes the end marker itself. For example, a start at 5 and an end at
                 ' 12 colour 8 characters.
-                .SelectionLength = (colorIndex - StartIndex + 1)
+                .SelectionLength = (EndIndex - StartIndex + 1)
                 .SelectionColor = pColor
                 ' The next search begins at the end marker, so spans never overlap. An unmatched
                 ' start marker ends the loop.
-                StartIndex = colorIndex
+                StartIndex = EndIndex
             End While
             ' Clears the selection so no text is left highlighted after colouring.
             .SelectionStart = 0
@@ -269,14 +269,14 @@ Public Class FormMain
     Private Function CheckNetFramework4Setup(Optional ByRef rSbSetting As System.Text.StringBuilder = Nothing) As Boolean
         Dim vVersionCheck As String = String.Empty
         Dim vFunc As Boolean = False
-        Dim vFunc2 As Boolean = False
+        Dim vFullInstalled As Boolean = False
         If rSbSetting Is Nothing Then
             rSbSetting = New System.Text.StringBuilder
         End If
         If GetRegistryValue("Software\Microsoft\NET Framework Setup\NDP\v4\Full", "Install", vVersionCheck, True) Then
             If vVersionCheck = "1" Then
                 vFunc = True
-                vFunc2 = True
+                vFullInstalled = True
                 If GetRegistryValue("Software\Microsoft\NET Framework Setup\NDP\v4\Full", "Version", vVersionCheck, True) Then
                     If vVersionCheck.IndexOf("4.0") >= 0 Then
                         rSbSetting.Append("　「.NET Framework 4(フル版)」がインストールされています。")
@@ -288,7 +288,7 @@ Public Class FormMain
                 End If
             End If
         End If
-        If vFunc2 = False Then
+        If vFullInstalled = False Then
             If GetRegistryValue("Software\Microsoft\NET Framework Setup\NDP\v4\Client", "Install", vVersionCheck, True) Then
                 If vVersionCheck = "1" Then
                     vFunc = True
