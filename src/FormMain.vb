@@ -252,10 +252,9 @@ Public Class FormMain
         End If
 
         '.NET4のチェック
-        Dim vChk4 As Boolean = CheckNetFramework4Setup(rSbSetting)
         ' Can only raise the flag, never clear one set by an earlier version.
-        If vChk4 Then
-            vFunc = vChk4
+        If CheckNetFramework4Setup(rSbSetting) Then
+            vFunc = True
         End If
 
         Return vFunc
@@ -481,7 +480,7 @@ Public Class FormMain
     End Function
 
     ''' <summary>
-    ''' CInt makes EnableIEHosting a DWORD 1, which CheckNetFramework4 reads back as "1". This
+    ''' EnableIEHosting is stored as the DWORD 1, which CheckNetFramework4 reads back as "1". This
     ''' writes to HKLM, so without admin rights only the alert from SetRegistryValue is returned. If
     ''' the architecture value cannot be read, the result is empty.
     ''' </summary>
@@ -495,7 +494,7 @@ Public Class FormMain
             Else
                 vRegstKey = "Software\Wow6432Node\Microsoft\.NETFramework"
             End If
-            If SetRegistryValue(vRegstKey, "EnableIEHosting", CInt("1"), True, vSbSetting) Then
+            If SetRegistryValue(vRegstKey, "EnableIEHosting", 1, True, vSbSetting) Then
                 vSbSetting.Append("　IEホスティングを有効にしました。")
                 vSbSetting.Append(vbCrLf)
             End If
